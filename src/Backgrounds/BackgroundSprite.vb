@@ -13,5 +13,13 @@ Public Class BackgroundSprite
         c.BackgroundImage = GameResources.GetPaulineImage()
     End Sub
 
+    ''' <summary>
+    ''' One step by the sprite's velocity, then a redraw.
+    ''' </summary>
+    Public Sub Advance()
+        Move(0, 1)
+        Tick()
+    End Sub
+
 End Class
 End Namespace

@@ -33,7 +33,7 @@ Public Class Barrier
 
     Public Sub ApplyHighlight()
         If highlighted Then
-            pic.BackgroundImage = GameResources.GetHighlightImage()
+            pic.BackgroundImage = GameResources.GetLadderBrokenImage()
         End If
     End Sub
 

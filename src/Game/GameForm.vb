@@ -1,6 +1,6 @@
 Imports Barriers
 Imports Vehicles
-Imports Scrolling
+Imports Backgrounds
 
 Namespace Game
 Public Class GameForm
@@ -9,7 +9,7 @@ Public Class GameForm
     Private dt_remainder As Double
     Private _gsp As Int64
     Private _gameDataContainer As PlatformGame.Player
-    Private anim As LaneScroller
+    Private anim As BackgroundSprite
 
     ''' <summary>
     ''' Holds 7 rows of 20 blocks, indices 0 to 139; the block for row r and column c is at (r - 1)
@@ -21,7 +21,7 @@ Public Class GameForm
     Private numCars, numLogs, numCarTotal As Integer
     Sub New()
         InitializeComponent()
-        anim = New LaneScroller(dkPBox)
+        anim = New BackgroundSprite(dkPBox)
 
         _gameDataContainer = New PlatformGame.Player(pBoxSprite, ClientSize.Width, ClientSize.Height)
 
@@ -55,6 +55,7 @@ Public Class GameForm
         Next
         SpawnLogs()
         _gameDataContainer.SetObstacles(logs)
+        _gameDataContainer.SetPlatforms(blocks)
         clock.Start()
     End Sub
     Private Sub SpawnLogs()

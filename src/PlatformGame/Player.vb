@@ -12,7 +12,7 @@ Namespace PlatformGame
         Private leftPressed As Boolean
         Private rightPressed As Boolean
 
-        Private obstacles(18) As cUtegFxel8xgeARZDL.Barrier
+        Private obstacles(18) As Barriers.Barrier
         Private platforms(140) As Vehicles.Vehicle
 
         Private speed = 7
@@ -65,7 +65,7 @@ Namespace PlatformGame
         ''' <summary>
         ''' TouchesBarrier reads indices 0 to 17, so this array needs 18 non-null entries.
         ''' </summary>
-        Public Sub SetObstacles(ByRef barriers() As cUtegFxel8xgeARZDL.Barrier)
+        Public Sub SetObstacles(ByRef barriers() As Barriers.Barrier)
             Me.obstacles = barriers
         End Sub
 

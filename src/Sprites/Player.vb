@@ -1,3 +1,5 @@
+Imports Barriers
+
 Namespace Sprites
 Public Class Player
     Inherits Sprites2.ControlSprite
