@@ -1,34 +1,4 @@
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class StartTests
-    Private Shared Function Field(Of T)(form As Game.GameForm, name As String) As T
-        Return CType(GetType(Game.GameForm).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), T)
-    End Function
-
-    ' Runs a form as Program does and hands it to check half a second after it is shown.
-    Private Shared Sub RunShown(check As Action(Of Game.GameForm))
-        Dim form As New Game.GameForm
-        Dim failure As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
-        ' An exception in an event of the form fails the test.
-        Dim thrown As Threading.ThreadExceptionEventHandler = Sub(s, e) If failure Is Nothing Then failure = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(e.Exception)
-        AddHandler Application.ThreadException, thrown
-        Using timer As New Timer With {.Interval = 500}
-            AddHandler timer.Tick, Sub()
-                                       timer.Stop()
-                                       Try
-                                           check(form)
-                                       Catch ex As Exception
-                                           failure = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
-                                       End Try
-                                       form.Close()
-                                   End Sub
-            timer.Start()
-            Application.Run(form)
-        End Using
-        RemoveHandler Application.ThreadException, thrown
-        If failure IsNot Nothing Then failure.Throw()
-    End Sub
-
     ' The row of each of the 18 barriers: three in odd rows, two in even rows.
     Private Shared ReadOnly BarrierRows As Integer() = {1, 1, 1, 2, 2, 3, 3, 3, 4, 4, 5, 5, 5, 6, 6, 7, 7, 7}
 

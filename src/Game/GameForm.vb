@@ -122,6 +122,11 @@ Public Class GameForm
         Next
     End Sub
     Private Sub GameForm_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+        ' A message box runs its own message loop, which may paint the form again: that paint
+        ' must not run a frame and show a second message box.
+        Static painting As Boolean
+        If painting Then Return
+        painting = True
         ' CH is total seconds since the clock started; DtD is the seconds since the previous
         ' frame.
         Dim CH As Double = clock.ElapsedMilliseconds / CDbl(1000)
@@ -157,6 +162,7 @@ Public Class GameForm
             Catch
             End Try
         Next
+        painting = False
         Me.Invalidate()
     End Sub
 
