@@ -145,4 +145,17 @@ Public Class PlayTests
             Assert.Equal(New PointF(80, 30), barrel.Position)
         End Sub, 4500)
     End Sub
+
+    <Fact>
+    Public Sub BarrelsKeepComingOnceTheirHundredAndOneSlotsAreUsed()
+        RunShown(Sub(form)
+            ' Time due for more than 101 barrels: each frame spawns one while over 10 seconds are due.
+            GetType(Game.GameForm).GetField("dt_remainder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, 1030.0)
+            For i = 1 To 110
+                form.Refresh()
+            Next
+            Assert.InRange(Field(Of Double)(form, "dt_remainder"), 0, 10)
+            Assert.DoesNotContain(Nothing, Field(Of Sprites.Player())(form, "cars"))
+        End Sub)
+    End Sub
 End Class

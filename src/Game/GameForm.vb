@@ -154,13 +154,9 @@ Public Class GameForm
         Me._gameDataContainer.Move(CH, DtD)
         Me._gameDataContainer.Tick()
 
-        ' An exception from any car is discarded so the remaining cars still move.
-        For i As Integer = 0 To numCarTotal
-            Try
-                cars(i).Move(CH, DtD)
-                cars(i).Tick()
-            Catch
-            End Try
+        For i As Integer = 0 To numCarTotal - 1
+            cars(i).Move(CH, DtD)
+            cars(i).Tick()
         Next
         painting = False
         Me.Invalidate()
@@ -169,11 +165,13 @@ Public Class GameForm
     Private Sub SpawnCar()
         Dim car As New PictureBox
         Me.Controls.Add(car)
-        ' cars has slots 0 to 100.
+        ' cars has slots 0 to 100; once all are used, the oldest barrel, long out of play, gives
+        ' up its slot.
+        If numLogs = cars.Length Then numLogs = 0
         cars(numLogs) = New Sprites.Player(car, ClientSize.Width, ClientSize.Height, logs, _gameDataContainer)
         cars(numLogs).Tick()
         numLogs += 1
-        numCarTotal += 1
+        If numCarTotal < cars.Length Then numCarTotal += 1
     End Sub
     Private Sub GameForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         _gameDataContainer.HandleKeyDown(e.KeyCode)

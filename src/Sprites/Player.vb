@@ -45,8 +45,8 @@ Public Class Player
             If Position.X = MinX Then
                 Position.X = 80
                 Position.Y = 30
-                ' Zero gravity leaves the vertical speed at 0 from now on, so the sprite stays at
-                ' its start point.
+                ' Zero gravity stops the roll from now on; the sprite is hidden and out of play, and
+                ' JumpCount, still 8, keeps it on the bottom.
                 GRAVITY = 0
                 Respawned = True
                 View.BackColor = Color.Empty
@@ -82,15 +82,19 @@ Public Class Player
         ElseIf IsAtFinishEs() Then
             dx = dx + 15
         Else
-            ' Flipping the sign turns the fall of 15 per move into a climb of 15.
+            ' Off the foot of a ladder: flipping the sign rolls the sprite the other way.
             GRAVITY = GRAVITY * -1
             onGround = False
             JumpCount += 1
         End If
+        ' dy, the roll whose sign GRAVITY sets, runs along a girder; dx takes the sprite down a
+        ' ladder.
         Me.Velocity.Y = dx
         Me.Velocity.X = dy
     End Sub
     Private Sub GameCharBed()
+        ' A hidden sprite is out of play.
+        If Respawned Then Return
         ' Any gap on either axis means no contact with the player.
         If Position.X > gameCh.Position.X + gameCh.Size.Width Then Return
         If Position.X + Size.Width < gameCh.Position.X Then Return
