@@ -3,7 +3,7 @@
 Public Class PlayTests
     ' Barriers 15 to 17 stand in row 7 and reach the bottom; one of them is broken.
     Private Shared Function BottomLadder(form As Game.GameForm, broken As Boolean) As Barriers.Barrier
-        Return Field(Of Barriers.Barrier())(form, "logs").Skip(15).Take(3).First(Function(b) b.IsHighlighted() = broken)
+        Return Field(Of Barriers.Barrier())(form, "ladders").Skip(15).Take(3).First(Function(b) b.IsHighlighted() = broken)
     End Function
 
     Private Shared Function Hold(player As PlatformGame.Player, key As Keys, seconds As Double) As PointF
@@ -16,7 +16,7 @@ Public Class PlayTests
     <Fact>
     Public Sub ArrowKeysWalkAt40PixelsASecond()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             player.Position = New PointF(100, player.WorldHeight - 10)
             Assert.Equal(140, Hold(player, Keys.Right, 1).X, 1)
             Assert.Equal(120, Hold(player, Keys.Left, 0.5).X, 1)
@@ -28,7 +28,7 @@ Public Class PlayTests
     <Fact>
     Public Sub WalkingStopsAtTheEdgesAndTheBottomHoldsThePlayer()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             player.Position = New PointF(10, player.WorldHeight - 10)
             Assert.Equal(New PointF(0, player.WorldHeight - 10), Hold(player, Keys.Left, 1))
             Assert.Equal(New PointF(player.WorldWidth - 10, player.WorldHeight - 10), Hold(player, Keys.Right, 10))
@@ -38,7 +38,7 @@ Public Class PlayTests
     <Fact>
     Public Sub PlayerFallsOntoTheGirderBelowOrToTheBottom()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             ' Column 19 of row 2 lies under x = 290, and no ladder stands that far right.
             Dim girder = Field(Of Vehicles.Vehicle())(form, "blocks")(20 + 19).Position.Y
             player.Position = New PointF(290, 40)
@@ -54,7 +54,7 @@ Public Class PlayTests
     <Fact>
     Public Sub UpClimbsALadderAndDownGoesBack()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             Dim bottom = player.WorldHeight - 10
             player.Position = New PointF(BottomLadder(form, False).Position.X + 2, bottom)
             Assert.Equal(bottom - 20, Hold(player, Keys.Up, 0.5).Y, 1)
@@ -66,7 +66,7 @@ Public Class PlayTests
     <Fact>
     Public Sub BrokenLadderOnlyJumps()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             Dim bottom = player.WorldHeight - 10
             player.Position = New PointF(BottomLadder(form, True).Position.X + 2, bottom)
             Assert.InRange(Hold(player, Keys.Up, 0.5).Y, bottom - 8, bottom)
@@ -76,7 +76,7 @@ Public Class PlayTests
     <Fact>
     Public Sub UpAwayFromALadderJumpsAndLandsWhereItStarted()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             player.Position = New PointF(290, 40)
             Steps(player, 2)
             Dim standing = player.Position.Y
@@ -89,9 +89,9 @@ Public Class PlayTests
     <Fact>
     Public Sub ClimbingIntoTheTopLeftWins()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
             ' Barriers 0 and 1 stand in row 1 in the left half; one at least is whole.
-            Dim ladder = Field(Of Barriers.Barrier())(form, "logs").Take(2).First(Function(b) Not b.IsHighlighted())
+            Dim ladder = Field(Of Barriers.Barrier())(form, "ladders").Take(2).First(Function(b) Not b.IsHighlighted())
             player.Position = New PointF(ladder.Position.X + 2, ladder.Position.Y + ladder.Size.Height - 12)
             Assert.False(player.IsInStartZone())
             player.HandleKeyDown(Keys.Up)
@@ -107,9 +107,9 @@ Public Class PlayTests
     <Fact>
     Public Sub FirstBarrelComesAfterFourSecondsAndTurnsAtTheFootOfItsLaddersToTheLeftEdge()
         RunShown(Sub(form)
-            Dim player = Field(Of PlatformGame.Player)(form, "_gameDataContainer")
-            Dim logs = Field(Of Barriers.Barrier())(form, "logs")
-            Dim barrels = Field(Of Sprites.Player())(form, "cars")
+            Dim player = Field(Of PlatformGame.Player)(form, "player")
+            Dim ladders = Field(Of Barriers.Barrier())(form, "ladders")
+            Dim barrels = Field(Of Sprites.Player())(form, "barrels")
             Assert.NotNull(barrels(0))
             Assert.Null(barrels(1))
             Dim barrel = barrels(0)
@@ -132,7 +132,7 @@ Public Class PlayTests
             Dim ground = {2, 3, 7, 8, 12, 13, 17}
             Assert.Equal(ground.Length, turns.Count)
             For k = 0 To ground.Length - 1
-                Dim ladder = logs(ground(k))
+                Dim ladder = ladders(ground(k))
                 ' The turn is seen after the frame's first step back, 0.3 pixels.
                 Assert.InRange(turns(k).X, ladder.Position.X - 5.5F, ladder.Position.X + ladder.Size.Width + 0.5F)
                 ' Its probe, 2 below its feet, has just left the ladder's foot; after the last turn
@@ -155,7 +155,7 @@ Public Class PlayTests
                 form.Refresh()
             Next
             Assert.InRange(Field(Of Double)(form, "dt_remainder"), 0, 10)
-            Assert.DoesNotContain(Nothing, Field(Of Sprites.Player())(form, "cars"))
+            Assert.DoesNotContain(Nothing, Field(Of Sprites.Player())(form, "barrels"))
         End Sub)
     End Sub
 End Class

@@ -22,15 +22,15 @@ Public Class StartTests
     <Fact>
     Public Sub LaddersReachTheGirderBelowOrTheBottom()
         RunShown(Sub(form)
-            Dim logs = Field(Of Barriers.Barrier())(form, "logs")
+            Dim ladders = Field(Of Barriers.Barrier())(form, "ladders")
             Dim blocks = Field(Of Vehicles.Vehicle())(form, "blocks")
             For i = 0 To 17
-                Dim row = BarrierRows(i), col = CInt(logs(i).Position.X / 25)
+                Dim row = BarrierRows(i), col = CInt(ladders(i).Position.X / 25)
                 ' Barrier takes whole pixels, so each end may be off by one.
                 Dim top = blocks((row - 1) * 20 + col).Position.Y
-                Assert.InRange(logs(i).Position.Y, top - 1, top + 1)
+                Assert.InRange(ladders(i).Position.Y, top - 1, top + 1)
                 Dim bottom = If(row = 7, form.ClientSize.Height, blocks(row * 20 + col).Position.Y + 5)
-                Assert.InRange(logs(i).Position.Y + logs(i).Size.Height, bottom - 1, bottom + 1)
+                Assert.InRange(ladders(i).Position.Y + ladders(i).Size.Height, bottom - 1, bottom + 1)
             Next
         End Sub)
     End Sub
@@ -38,15 +38,15 @@ Public Class StartTests
     <Fact>
     Public Sub OneLadderAtMostARowIsBrokenAndShowsTheBrokenImage()
         RunShown(Sub(form)
-            Dim logs = Field(Of Barriers.Barrier())(form, "logs")
+            Dim ladders = Field(Of Barriers.Barrier())(form, "ladders")
             Dim colour = Function(b As Barriers.Barrier) CType(b.View.BackgroundImage, Bitmap).GetPixel(0, 0)
-            Dim whole = colour(logs.First(Function(b) b IsNot Nothing AndAlso Not b.IsHighlighted()))
+            Dim whole = colour(ladders.First(Function(b) b IsNot Nothing AndAlso Not b.IsHighlighted()))
             For row = 1 To 7
                 Dim r = row
-                Dim broken = Enumerable.Range(0, 18).Where(Function(i) BarrierRows(i) = r AndAlso logs(i).IsHighlighted()).ToList()
+                Dim broken = Enumerable.Range(0, 18).Where(Function(i) BarrierRows(i) = r AndAlso ladders(i).IsHighlighted()).ToList()
                 Assert.InRange(broken.Count, If(row Mod 2 = 1, 1, 0), 1)
                 For Each i In broken
-                    Assert.NotEqual(whole, colour(logs(i)))
+                    Assert.NotEqual(whole, colour(ladders(i)))
                 Next
             Next
         End Sub)
