@@ -3,7 +3,7 @@
 Public Class PlayTests
     ' Barriers 15 to 17 stand in row 7 and reach the bottom; one of them is broken.
     Private Shared Function BottomLadder(form As Game.GameForm, broken As Boolean) As Barriers.Barrier
-        Return Field(Of Barriers.Barrier())(form, "ladders").Skip(15).Take(3).First(Function(b) b.IsHighlighted() = broken)
+        Return Field(Of Barriers.Barrier())(form, "ladders").Skip(15).Take(3).First(Function(b) b.IsBroken() = broken)
     End Function
 
     Private Shared Function Hold(player As PlatformGame.Player, key As Keys, seconds As Double) As PointF
@@ -91,7 +91,7 @@ Public Class PlayTests
         RunShown(Sub(form)
             Dim player = Field(Of PlatformGame.Player)(form, "player")
             ' Barriers 0 and 1 stand in row 1 in the left half; one at least is whole.
-            Dim ladder = Field(Of Barriers.Barrier())(form, "ladders").Take(2).First(Function(b) Not b.IsHighlighted())
+            Dim ladder = Field(Of Barriers.Barrier())(form, "ladders").Take(2).First(Function(b) Not b.IsBroken())
             player.Position = New PointF(ladder.Position.X + 2, ladder.Position.Y + ladder.Size.Height - 12)
             Assert.False(player.IsInStartZone())
             player.HandleKeyDown(Keys.Up)

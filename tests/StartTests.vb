@@ -40,10 +40,10 @@ Public Class StartTests
         RunShown(Sub(form)
             Dim ladders = Field(Of Barriers.Barrier())(form, "ladders")
             Dim colour = Function(b As Barriers.Barrier) CType(b.View.BackgroundImage, Bitmap).GetPixel(0, 0)
-            Dim whole = colour(ladders.First(Function(b) b IsNot Nothing AndAlso Not b.IsHighlighted()))
+            Dim whole = colour(ladders.First(Function(b) b IsNot Nothing AndAlso Not b.IsBroken()))
             For row = 1 To 7
                 Dim r = row
-                Dim broken = Enumerable.Range(0, 18).Where(Function(i) BarrierRows(i) = r AndAlso ladders(i).IsHighlighted()).ToList()
+                Dim broken = Enumerable.Range(0, 18).Where(Function(i) BarrierRows(i) = r AndAlso ladders(i).IsBroken()).ToList()
                 Assert.InRange(broken.Count, If(row Mod 2 = 1, 1, 0), 1)
                 For Each i In broken
                     Assert.NotEqual(whole, colour(ladders(i)))

@@ -4,13 +4,13 @@ Imports Resources
 Namespace Barriers
 Public Class Barrier
     Inherits ControlSprite
-    Private highlighted As Boolean
+    Private broken As Boolean
     Private pic As Control
     ''' <summary>
-    ''' The width is fixed at 15 and h sets the height; vel decides whether the highlight image
-    ''' replaces the ladder image.
+    ''' The width is fixed at 15 and h sets the height; a broken ladder shows the broken
+    ''' ladder image in place of the ladder image.
     ''' </summary>
-    Public Sub New(ByVal _control As Control, ByVal h As Int32, ByVal x As Int32, ByVal y As Int32, ByVal vel As Boolean)
+    Public Sub New(ByVal _control As Control, ByVal h As Int32, ByVal x As Int32, ByVal y As Int32, ByVal broken As Boolean)
         MyBase.New(_control)
         pic = _control
         pic.Height = h
@@ -20,19 +20,19 @@ Public Class Barrier
 
         ' Runs after the height and width are set, so the sprite size matches the control.
         SyncSizeFromControl()
-        highlighted = vel
+        Me.broken = broken
         Position.X = x
         Position.Y = y
-        ApplyHighlight()
+        ShowBroken()
 
     End Sub
 
-    Public Function IsHighlighted() As Boolean
-        Return highlighted
+    Public Function IsBroken() As Boolean
+        Return broken
     End Function
 
-    Public Sub ApplyHighlight()
-        If highlighted Then
+    Public Sub ShowBroken()
+        If broken Then
             pic.BackgroundImage = GameResources.GetLadderBrokenImage()
         End If
     End Sub

@@ -69,7 +69,7 @@ Public Class GameForm
         Dim height1, height2, height3 As Single
         For row As Integer = 1 To 7
             ' Random.Next excludes its upper bound, so broken is 1 to 3 and picks which barrier in
-            ' the row is highlighted; in even rows a broken of 2 highlights none.
+            ' the row is broken; in even rows a broken of 2 breaks none.
             broken = rnd.Next(1, 4)
             ' The column ranges 1-3, 4-6 and 7-9 never overlap, so a row's barriers never share a
             ' column; e.g. column 8 gives x = 200.

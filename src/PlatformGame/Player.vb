@@ -112,11 +112,11 @@ Namespace PlatformGame
             Dim index As Integer
 
             For index = 0 To 17
-                ' Edges count as touching. A highlighted barrier is ignored, and any other barrier
+                ' Edges count as touching. A broken barrier is ignored, and any other barrier
                 ' ends a jump as a side effect.
                 If Not Me.Position.X > obstacles(index).Position.X + obstacles(index).Size.Width AndAlso Not Me.Position.X + Me.Size.Width < obstacles(index).Position.X AndAlso Not Me.Position.Y > obstacles(index).Position.Y + obstacles(index).Size.Height AndAlso Not Me.Position.Y + Me.Size.Height < obstacles(index).Position.Y Then
                     obstacles(index).Tick()
-                    If Not obstacles(index).IsHighlighted() Then Me.isJumping = False : Return True
+                    If Not obstacles(index).IsBroken() Then Me.isJumping = False : Return True
                 End If
             Next
 
