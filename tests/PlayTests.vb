@@ -127,7 +127,7 @@ Public Class PlayTests
                     direction = -direction
                     turns.Add(barrel.Position)
                 End If
-                If CBool(barrel.Respawned) Then Exit For
+                If barrel.Respawned Then Exit For
             Next
             Dim ground = {2, 3, 7, 8, 12, 13, 17}
             Assert.Equal(ground.Length, turns.Count)
@@ -140,7 +140,7 @@ Public Class PlayTests
                 Assert.InRange(turns(k).Y + 7, ladder.Position.Y + ladder.Size.Height, ladder.Position.Y + ladder.Size.Height + 2)
             Next
             Assert.Equal(form.ClientSize.Height - 5, lowest)
-            Assert.True(CBool(barrel.Respawned))
+            Assert.True(barrel.Respawned)
             Assert.NotEqual(Color.Black, barrel.View.BackColor)
             Assert.Equal(New PointF(80, 30), barrel.Position)
         End Sub, 4500)
