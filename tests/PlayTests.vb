@@ -93,11 +93,11 @@ Public Class PlayTests
             ' Barriers 0 and 1 stand in row 1 in the left half; one at least is whole.
             Dim ladder = Field(Of Barriers.Barrier())(form, "ladders").Take(2).First(Function(b) Not b.IsBroken())
             player.Position = New PointF(ladder.Position.X + 2, ladder.Position.Y + ladder.Size.Height - 12)
-            Assert.False(player.IsInStartZone())
+            Assert.False(player.IsInGoalZone())
             player.HandleKeyDown(Keys.Up)
             Steps(player, 2)
             player.HandleKeyUp(Keys.Up)
-            Dim won = player.IsInStartZone()
+            Dim won = player.IsInGoalZone()
             ' Out of the zone again before the form paints, which would show the message box.
             player.Position = New PointF(10, player.WorldHeight - 10)
             Assert.True(won)

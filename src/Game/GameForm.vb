@@ -133,7 +133,7 @@ Public Class GameForm
         Dim dt As Double = elapsed - last
 
         ' The message box blocks until it is dismissed, and then the application restarts.
-        If player.IsInStartZone() Then
+        If player.IsInGoalZone() Then
             MessageBox.Show("Congratulations! You won in " & elapsed & " seconds!")
             Application.Exit()
             Application.Restart()

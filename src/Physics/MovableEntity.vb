@@ -17,21 +17,21 @@ Public Class MovableEntity
     End Sub
 
     'Create our animated box with parameters
-    Public Sub New(ByVal xx As Single, ByVal yy As Single, ByVal ww As Single, ByVal hh As Single)
-        Position.X = xx
-        Position.Y = yy
-        Size.Width = ww
-        Size.Height = hh
+    Public Sub New(ByVal x As Single, ByVal y As Single, ByVal width As Single, ByVal height As Single)
+        Position.X = x
+        Position.Y = y
+        Size.Width = width
+        Size.Height = height
 
     End Sub
 
     ''' <summary>
-    ''' DN scales the velocity, so a Velocity.X of 50 with DN 0.02 moves 1 unit; CH is not used
-    ''' here.
+    ''' factor scales the velocity, so a Velocity.X of 50 with factor 0.02 moves 1 unit; elapsed is
+    ''' not used here.
     ''' </summary>
-    Public Overridable Sub Move(ByVal CH As Double, ByVal DN As Double)
-        Position.X += Velocity.X * CSng(DN)
-        Position.Y += Velocity.Y * CSng(DN)
+    Public Overridable Sub Move(ByVal elapsed As Double, ByVal factor As Double)
+        Position.X += Velocity.X * CSng(factor)
+        Position.Y += Velocity.Y * CSng(factor)
     End Sub
 
     Public Overridable Sub Tick()

@@ -28,7 +28,7 @@ Namespace PlatformGame
         Public Sub New(ByVal viewControl As Control, ByVal areaWidth As Single, ByVal areaHeight As Single)
             MyBase.New(viewControl)
 
-            viewControl.BackgroundImage = CType(Resources.GameResources.GetMarioImage(), Image)
+            viewControl.BackgroundImage = Resources.GameResources.GetMarioImage()
             WorldWidth = areaWidth
             WorldHeight = areaHeight
             MinX = 0
@@ -69,7 +69,7 @@ Namespace PlatformGame
             Me.obstacles = barriers
         End Sub
 
-        Public Function IsInStartZone() As Boolean
+        Public Function IsInGoalZone() As Boolean
             ' True only near the top (Y under 30) and in the left half.
             If Me.Position.Y < 30 And Me.Position.X < Me.WorldWidth / 2 Then Return True Else Return False
         End Function
